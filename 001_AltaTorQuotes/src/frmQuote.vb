@@ -196,7 +196,7 @@ Public Class frmQuote
         QuoteTimer.Start()
     End Select
     mnuRandomSelect.Checked = ConfigFile.Read("RandomSelect")
-    Language = ConfigFile.Read("Language")
+    Language = ConfigFile.Read("LANGUAGE")
     ' The codes match the values passed to ChangeLanguage.
     Select Case Language
       Case "100"
@@ -585,8 +585,8 @@ Public Class frmQuote
       ' Nothing is copied when no signature exists. Both HTML and plain text are set so the target
       ' program can pick the format it supports.
       If Signature.Count > 0 Then
-        oData.SetData(DataFormats.Html, Signature.Read(AltaTor.Quotes.Data.Signature.eSignatureType.type_html, 1, Startup.gQuote))
-        oData.SetData(DataFormats.Text, Signature.Read(AltaTor.Quotes.Data.Signature.eSignatureType.type_text, 1, Startup.gQuote))
+        oData.SetData(DataFormats.Html, Signature.Read(AltaTor.Quotes.Data.Signature.eSignatureType.HTM, 1, Startup.gQuote))
+        oData.SetData(DataFormats.Text, Signature.Read(AltaTor.Quotes.Data.Signature.eSignatureType.TXT, 1, Startup.gQuote))
         System.Windows.Forms.Clipboard.SetDataObject(oData)
       End If
 

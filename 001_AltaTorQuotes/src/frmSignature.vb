@@ -30,7 +30,7 @@ Public Class frmSignature
         ' Opens the first stored signature, or starts an unsaved one when none are stored.
         If oSignatureData.Count > 0 Then
             mIndex = 1
-            HTMLSignature.InnerHtml = oSignatureData.Read(Data.Signature.eSignatureType.eHTML, mIndex)
+            HTMLSignature.InnerHtml = oSignatureData.Read(Data.Signature.eSignatureType.HTM, mIndex)
             Me.Text = oSignatureData.Name(mIndex)
         Else
             NewSignature()
@@ -136,7 +136,7 @@ Public Class frmSignature
         ' A stored signature prompts only when the editor differs from the stored HTML. An unsaved
         ' one always prompts because there is nothing to compare against.
         If mIndex <> 0 Then
-            If oSignature.Read(Data.Signature.eSignatureType.eHTML, mIndex) <> HTMLSignature.InnerHtml Then
+            If oSignature.Read(Data.Signature.eSignatureType.HTM, mIndex) <> HTMLSignature.InnerHtml Then
                 If MsgBox(Language(75), MsgBoxStyle.YesNo, Language(56)) = MsgBoxResult.Yes Then
                     SaveSignature()
                 End If
@@ -193,7 +193,7 @@ Public Class frmSignature
 
         mIndex = oSignature.Add([Type], mDefaultSignature, HTMLSignature.InnerText, gQuote)
         ' Reloads from the store so the editor shows what was actually saved.
-        HTMLSignature.InnerHtml = oSignature.Read(Data.Signature.eSignatureType.eHTML, mIndex)
+        HTMLSignature.InnerHtml = oSignature.Read(Data.Signature.eSignatureType.HTM, mIndex)
         Me.Text = oSignature.Name(mIndex)
         AddSignatureMenu()
 
@@ -253,7 +253,7 @@ Public Class frmSignature
             ' is signature 1.
             mIndex = aMenu.Index + 1
             Me.Text = aSignature.Name(mIndex)
-            HTMLSignature.InnerHtml = aSignature.Read(Data.Signature.eSignatureType.eHTML, mIndex)
+            HTMLSignature.InnerHtml = aSignature.Read(Data.Signature.eSignatureType.HTM, mIndex)
             ' Rebuilt so the check mark follows the quote file of the newly selected signature.
             AddQuoteMenu()
         Catch ex As Exception
@@ -276,7 +276,7 @@ Public Class frmSignature
                 Else
                     mIndex = 1
                     Me.Text = aSignature.Name(mIndex)
-                    HTMLSignature.InnerHtml = aSignature.Read(Data.Signature.eSignatureType.eHTML, mIndex)
+                    HTMLSignature.InnerHtml = aSignature.Read(Data.Signature.eSignatureType.HTM, mIndex)
                 End If
             End If
         Catch ex As Exception
@@ -354,7 +354,7 @@ Public Class frmSignature
 
     Private Sub mnuOutlook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOutlook.Click
         Try
-            ConnectHelper(Data.Signature.eMailerType.eOutlook)
+            ConnectHelper(Data.Signature.eMailerType.Outlook)
         Catch ex As Exception
             ReportError(ex)
         End Try
@@ -362,7 +362,7 @@ Public Class frmSignature
 
     Private Sub mnuOutlookExpress_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOutlookExpress.Click
         Try
-            ConnectHelper(Data.Signature.eMailerType.eOutlookExpress)
+            ConnectHelper(Data.Signature.eMailerType.OutlookExpress)
         Catch ex As Exception
             ReportError(ex)
         End Try
@@ -370,7 +370,7 @@ Public Class frmSignature
 
     Private Sub mnuThunderbird_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuThunderbird.Click
         Try
-            ConnectHelper(Data.Signature.eMailerType.eThunderbird)
+            ConnectHelper(Data.Signature.eMailerType.Thunderbird)
         Catch ex As Exception
             ReportError(ex)
         End Try

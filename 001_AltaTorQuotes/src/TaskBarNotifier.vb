@@ -51,7 +51,7 @@ Namespace UI
             End Get
             Set(ByVal value As Boolean)
                 mTextClickEnabled = value
-                mContent.Cursor = IIf(value, Cursors.Hand, Cursors.Default)
+                mContent.Cursor = If(value, Cursors.Hand, Cursors.Default)
             End Set
         End Property
 

@@ -93,7 +93,7 @@ Namespace Global.AltaTor.Quotes.Data
             chosen.RemoveAll(Function(name) name.ToLower = file.ToLower)
             If Not checked Then chosen.Add(file)
             For i As Integer = 0 To Math.Max(chosen.Count - 1, FileCount)
-                settings.Save(key & IIf(i = 0, "", i), IIf(i < chosen.Count, chosen(i), ""))
+                settings.Save(key & If(i = 0, "", i), If(i < chosen.Count, chosen(i), ""))
             Next
         End Sub
 
@@ -101,7 +101,7 @@ Namespace Global.AltaTor.Quotes.Data
             Dim settings As New Settings
             Dim chosen As New List(Of String)
             For i As Integer = 0 To FileCount
-                Dim file As String = settings.Read(key & IIf(i = 0, "", i))
+                Dim file As String = settings.Read(key & If(i = 0, "", i))
                 If file <> "" AndAlso Not chosen.Contains(file) Then chosen.Add(file)
             Next
             Return chosen

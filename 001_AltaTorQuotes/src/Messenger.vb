@@ -14,8 +14,13 @@ Public Class Messenger
         Public lpData As IntPtr
     End Structure
 
-    Private Declare Ansi Function FindWindowEx Lib "user32" Alias "FindWindowExA" (ByVal hwndParent As IntPtr, ByVal hwndChildAfter As IntPtr, ByVal lpszClass As String, ByVal lpszWindow As String) As IntPtr
-    Private Declare Ansi Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByRef lParam As COPYDATASTRUCT) As IntPtr
+    <DllImport("user32", EntryPoint:="FindWindowExA", CharSet:=CharSet.Ansi)> _
+    Private Shared Function FindWindowEx(ByVal hwndParent As IntPtr, ByVal hwndChildAfter As IntPtr, ByVal lpszClass As String, ByVal lpszWindow As String) As IntPtr
+    End Function
+
+    <DllImport("user32", EntryPoint:="SendMessageA")> _
+    Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByRef lParam As COPYDATASTRUCT) As IntPtr
+    End Function
 
     ''' <summary>
     ''' Switches the Music entry on with the quote and its author's name.

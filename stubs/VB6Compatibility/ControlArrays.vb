@@ -2,11 +2,11 @@
 ' controls kept by index, with one Click event raised with the clicked control as sender.
 Imports System.ComponentModel
 
-Public MustInherit Class BaseControlArray
+Public MustInherit Class BaseControlArray(Of T As Component)
     Inherits Component
     Implements ISupportInitialize
 
-    Protected ReadOnly Items As New SortedList(Of Short, Object)
+    Protected ReadOnly Items As New SortedList(Of Short, T)
 
     Public Event Click As EventHandler
 
@@ -18,13 +18,19 @@ Public MustInherit Class BaseControlArray
         RaiseEvent Click(sender, e)
     End Sub
 
-    Protected Sub Store(ByVal item As Object, ByVal index As Short)
+    Protected Sub Store(ByVal item As T, ByVal index As Short)
         Items(index) = item
     End Sub
 
-    Public Function GetIndex(ByVal item As Object) As Short
+    Public Function GetIndex(ByVal item As T) As Short
         Return Items.Keys(Items.IndexOfValue(item))
     End Function
+
+    Default Public ReadOnly Property Item(ByVal index As Short) As T
+        Get
+            Return Items(index)
+        End Get
+    End Property
 
     Public ReadOnly Property Count() As Integer
         Get
@@ -44,7 +50,7 @@ Public MustInherit Class BaseControlArray
 End Class
 
 Public Class MenuItemArray
-    Inherits BaseControlArray
+    Inherits BaseControlArray(Of MenuItem)
 
     Public Sub New(ByVal container As IContainer)
         MyBase.New(container)
@@ -55,11 +61,6 @@ Public Class MenuItemArray
         AddHandler item.Click, AddressOf OnClick
     End Sub
 
-    Default Public ReadOnly Property Item(ByVal index As Short) As MenuItem
-        Get
-            Return CType(Items(index), MenuItem)
-        End Get
-    End Property
 
     ''' <summary>
     ''' Adds a new item to the array, in the parent menu right after the array's last item.
@@ -73,7 +74,7 @@ Public Class MenuItemArray
 End Class
 
 Public Class ButtonArray
-    Inherits BaseControlArray
+    Inherits BaseControlArray(Of Button)
 
     Public Sub New(ByVal container As IContainer)
         MyBase.New(container)
@@ -84,9 +85,4 @@ Public Class ButtonArray
         AddHandler item.Click, AddressOf OnClick
     End Sub
 
-    Default Public ReadOnly Property Item(ByVal index As Short) As Button
-        Get
-            Return CType(Items(index), Button)
-        End Get
-    End Property
 End Class

@@ -35,7 +35,8 @@ Namespace Global.AltaTor.Quotes.Data
 
         ''' <summary>
         ''' Draws a quote from a random file: of all files with RandomSelect on, else of the chosen
-        ''' ones (QuoteFile, QuoteFile1 … QuoteFileN). Sets the file and the quote's line in it.
+        ''' ones (QuoteFile, QuoteFile1 … QuoteFileN). Sets the file and the quote's line in it, or the
+        ''' file to "" when no quote is drawn.
         ''' </summary>
         Public Function Read(ByRef file As String, ByRef position As Integer) As String
             Dim settings As New Settings
@@ -48,9 +49,11 @@ Namespace Global.AltaTor.Quotes.Data
                 files = ChosenFiles("QuoteFile")
             End If
             files.RemoveAll(AddressOf Missing)
+            file = ""
             If files.Count = 0 Then Return ""
             file = files(mRandom.Next(files.Count))
-            Return ReadFrom(file, position)
+            Read = ReadFrom(file, position)
+            If Read = "" Then file = ""
         End Function
 
         ''' <summary>
@@ -77,7 +80,11 @@ Namespace Global.AltaTor.Quotes.Data
             IO.File.WriteAllLines(file, lines.ToArray())
         End Sub
 
+        ''' <summary>
+        ''' Removes the quote at position from file; file "" (no quote shown) removes nothing.
+        ''' </summary>
         Public Sub DeleteFromDataFile(ByVal file As String, ByVal position As Integer)
+            If file = "" Then Return
             Dim lines As New List(Of String)(IO.File.ReadAllLines(file))
             lines.RemoveAt(position)
             IO.File.WriteAllLines(file, lines.ToArray())

@@ -101,6 +101,44 @@ Public Class QuoteJobsTests
     End Sub
 
     <Fact>
+    Public Sub DeleteQuoteWithNoQuoteShownChangesNoFile()
+        Dim tray As frmQuote = NewTray()
+        Dim dialogs As Integer
+        DataFile(tray, 0).PerformClick()
+
+        Answering(Sub(dialog)
+                      dialogs += 1
+                      dialog.DialogResult = DialogResult.Yes
+                  End Sub, Sub() tray.mnuDeleteQuote.PerformClick())
+
+        Assert.Equal(1, dialogs)
+        Assert.Equal(2, IO.File.ReadAllLines(Business).Length)
+        Assert.Single(IO.File.ReadAllLines(Tech))
+    End Sub
+
+    <Fact>
+    Public Sub EditQuotesDataFileOpensTheFileWithSlashes()
+        Dim handler As String = IO.Path.Combine(IO.Path.GetTempPath(), "xdg-open-log")
+        Dim opened As String = handler & "/opened.txt"
+        IO.Directory.CreateDirectory(handler)
+        IO.File.Delete(opened)
+        IO.File.WriteAllText(handler & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" > " & opened & ".part; mv " & opened & ".part " & opened & vbLf)
+        Process.Start("chmod", "+x " & handler & "/xdg-open").WaitForExit()
+        Dim path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", handler & ":" & path)
+        Try
+            Answering(Reply(DialogResult.OK), Sub() NewTray().mnuEditDataFile.MenuItems(1).PerformClick())
+            Dim clock As Stopwatch = Stopwatch.StartNew()
+            Do Until IO.File.Exists(opened) OrElse clock.ElapsedMilliseconds > 5000
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.Equal(Tech.Replace("\", "/"), IO.File.ReadAllText(opened).TrimEnd())
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub QuoteGoesToTheClipboardWithRealLineBreaks()
         Dim tray As frmQuote = NewTray()
         Startup.gQuote = "Go.|Eve"

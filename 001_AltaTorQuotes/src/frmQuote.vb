@@ -51,7 +51,7 @@ Public Class frmQuote
     MOD_WIN = &H8
   End Enum
 
-  Public Delegate Sub WndProcA(ByRef m As Message)
+  Public Delegate Function WndProcA(ByVal hWnd As Integer, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
   <System.Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.FunctionPtr)> _
   Private callback As WndProcA
@@ -76,6 +76,13 @@ Public Class frmQuote
     End If
     MyBase.WndProc(m)
   End Sub
+  ''' <summary>
+  ''' The window procedure that HookHelper sets on the form's window. Every message goes on to the
+  ''' procedure that was there before, which hands it to WndProc.
+  ''' </summary>
+  Private Function HookWndProc(ByVal hWnd As Integer, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+    Return CallWindowProc(mlpPrevWndProc, hWnd, Msg, wParam, lParam)
+  End Function
   Private Sub Hook()
     ' this hotkey will be hooked now
     ' Get full path to hot keys app
@@ -119,12 +126,12 @@ Public Class frmQuote
   Private Sub HookHelper()
     ' The delegate is kept in a field so it stays referenced while native code holds a pointer to
     ' it. A local would be free for collection.
-    callback = AddressOf WndProc
+    callback = AddressOf HookWndProc
     ' The atom made from the current time string is used as the hotkey id. Unhook deletes the atom
     ' and unregisters with this same id.
     mAtomID = GlobalAddAtom(Now)
     ' The returned value is kept so Unhook can pass it back through SetWindowLongA.
-    mlpPrevWndProc = SetWindowLong(Runtime.InteropServices.Marshal.GetHINSTANCE(System.Reflection.Assembly.GetExecutingAssembly().GetModules()(0)).ToInt32, mWL_WNDPROC, callback)
+    mlpPrevWndProc = SetWindowLong(Me.Handle.ToInt32, mWL_WNDPROC, callback)
 
     ' Asc("Q") is 81, which is also the virtual key code of the Q key, so with MOD_WIN this is
     ' Win+Q.
@@ -297,7 +304,7 @@ Public Class frmQuote
     Dim UpdateApplicationVersion As String
     Dim Document As New XmlDocument
     Dim Elem As XmlElement
-    CurrentApplicationVersion = Assembly.GetExecutingAssembly().GetName().Version.ToString.Replace(".", "")
+    CurrentApplicationVersion = Assembly.GetExecutingAssembly().GetName().Version.ToString
     Try
       Dim ReaderSettings As New XmlReaderSettings
       ' DTD declarations in the downloaded file are skipped rather than processed.
@@ -308,13 +315,12 @@ Public Class frmQuote
       If Not Document Is Nothing Then
         Elem = CType(Document.SelectSingleNode("Quotes"), XmlElement)
         version = Elem.GetAttribute("version")
-        UpdateApplicationVersion = version.Replace(".", "")
+        UpdateApplicationVersion = version
 
-        ' If either string is not numeric, no comparison is made and the result is False.
-        If IsNumeric(CurrentApplicationVersion) And IsNumeric(UpdateApplicationVersion) Then
-          If CInt(CurrentApplicationVersion) < CInt(UpdateApplicationVersion) Then
-            Return True
-          End If
+        ' Compared part by part, so 1.0.10.0 is newer than 1.0.9.0. A version that is not a list
+        ' of numbers ends in the Catch, and the result is False.
+        If New Version(CurrentApplicationVersion) < New Version(UpdateApplicationVersion) Then
+          Return True
         End If
 
       End If
@@ -565,12 +571,10 @@ Public Class frmQuote
   End Sub
 #End Region
   Private Sub mnuChangeSignature_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangeSignature.Click
-    Dim lSignature As frmSignature
-    lSignature = New frmSignature
     Try
-      lSignature = New frmSignature
-      lSignature.ShowDialog()
-      lSignature.Dispose()
+      Using lSignature As New frmSignature
+        lSignature.ShowDialog()
+      End Using
     Catch Ev As Exception
       ReportError(Ev)
     End Try
@@ -675,7 +679,7 @@ Public Class frmQuote
       Language.Checked = True
     Else
       mnuEnglish.Checked = True
-
+      SelectedLanguage = 100
     End If
     gSelectedLanguage = SelectedLanguage
     Config.Save("LANGUAGE", gSelectedLanguage)
@@ -700,6 +704,7 @@ Public Class frmQuote
       IntervalMenu.Checked = True
     Else
       mnuIntervalNone.Checked = True
+      Interval = 0
     End If
     Settings.Save("Interval", Interval)
     If mnuIntervalNone.Checked Then

@@ -82,7 +82,7 @@ Public Class frmSignature
         Dim oSignature As New Data.Signature
         Dim oQuoteFile As String
 
-        For Each aItem In mnuSelect.MenuItems
+        For Each aItem In mnuChooseDataFile.MenuItems
             RemoveHandler aItem.Click, AddressOf On_Select_Quote
         Next
         mnuChooseDataFile.MenuItems.Clear()
@@ -159,18 +159,18 @@ Public Class frmSignature
             ' The first save asks for a name and folder. If the name already exists nothing is
             ' stored and mIndex stays 0.
             If mIndex = 0 Then
-                Dim oDialog As New frmSaveSignature
-                If oDialog.ShowDialog(Me) = DialogResult.Yes Then
-                    oName = oDialog.SignatureName
-                    oPath = oDialog.FilePath
-                    oDialog.Dispose()
-                    If Not oSignature.Exists(oName) Then
-                        ' Add returns the new index, which becomes the current signature.
-                        mIndex = oSignature.Add(oPath & "\" & oName, HTMLSignature.InnerHtml, HTMLSignature.InnerText, gQuote)
-                        AddSignatureMenu()
-                        Me.Text = oName
+                Using oDialog As New frmSaveSignature
+                    If oDialog.ShowDialog(Me) = DialogResult.Yes Then
+                        oName = oDialog.SignatureName
+                        oPath = oDialog.FilePath
+                        If Not oSignature.Exists(oName) Then
+                            ' Add returns the new index, which becomes the current signature.
+                            mIndex = oSignature.Add(oPath & "\" & oName, HTMLSignature.InnerHtml, HTMLSignature.InnerText, gQuote)
+                            AddSignatureMenu()
+                            Me.Text = oName
+                        End If
                     End If
-                End If
+                End Using
             Else
                 oSignature.Save(mIndex, HTMLSignature.InnerHtml, HTMLSignature.InnerText, gQuote)
             End If
@@ -191,6 +191,8 @@ Public Class frmSignature
 
         CheckSaved()
 
+        ' The default text goes into the editor first, so that the plain text stored is its own.
+        HTMLSignature.InnerHtml = mDefaultSignature
         mIndex = oSignature.Add([Type], mDefaultSignature, HTMLSignature.InnerText, gQuote)
         ' Reloads from the store so the editor shows what was actually saved.
         HTMLSignature.InnerHtml = oSignature.Read(Data.Signature.eSignatureType.HTM, mIndex)
@@ -245,13 +247,16 @@ Public Class frmSignature
 
         Dim aMenu As MenuItem
         Dim aSignature As New Data.Signature
+        Dim aIndex As Integer
 
         Try
-            CheckSaved()
             aMenu = CType(sender, MenuItem)
             ' Menu items are zero-based and were added in store order from 1 to Count, so item 0
-            ' is signature 1.
-            mIndex = aMenu.Index + 1
+            ' is signature 1. Read before CheckSaved, whose save of a new signature rebuilds the
+            ' menu and takes aMenu out of it.
+            aIndex = aMenu.Index + 1
+            CheckSaved()
+            mIndex = aIndex
             Me.Text = aSignature.Name(mIndex)
             HTMLSignature.InnerHtml = aSignature.Read(Data.Signature.eSignatureType.HTM, mIndex)
             ' Rebuilt so the check mark follows the quote file of the newly selected signature.

@@ -3,7 +3,8 @@
  * libuser32.so and libkernel32.so beside quotes.exe, with only the functions the program declares.
  *  - It plays Messenger's window (class MsnMsgrUIManager): the text of each WM_COPYDATA sent to it
  *    is appended, as UTF-8, to $TMPDIR/MsnMsgrUIManager.txt (/tmp when TMPDIR is unset).
- *  - It takes the hotkey calls: atoms are numbered, registrations remembered, and the calls succeed.
+ *  - It takes the hotkey calls: atoms are numbered, registrations and window procedures remembered,
+ *    and the calls succeed.
  */
 #include <stdio.h>
 #include <stdlib.h>
@@ -13,12 +14,15 @@
 #define WM_COPYDATA 0x004A
 #define MESSENGER_WINDOW ((intptr_t)0x4D53)
 #define MAX_HOTKEYS 64
+#define MAX_WINDOWS 64
 
 typedef struct { intptr_t dwData; int32_t cbData; const uint16_t *lpData; } COPYDATASTRUCT;
 
 static int next_atom = 0xC000;
 static struct { int hwnd, id, modifiers, vk; } hotkeys[MAX_HOTKEYS];
 static int hotkey_count = 0;
+static struct { int hwnd; intptr_t proc; } windows[MAX_WINDOWS];
+static int window_count = 0;
 
 intptr_t FindWindowExA(intptr_t parent, intptr_t after, const char *class_name, const char *title)
 {
@@ -93,7 +97,22 @@ int UnregisterHotKey(int hwnd, int id)
     return 0;
 }
 
+/* Keeps the window procedure of each window (the index is always GWL_WNDPROC here) and returns the
+ * one it had before. */
 int SetWindowLongA(int hwnd, int index, intptr_t value)
 {
-    return 0;
+    int i;
+    intptr_t before;
+    for (i = 0; i < window_count && windows[i].hwnd != hwnd; i++)
+        ;
+    if (i == MAX_WINDOWS)
+        return 0;
+    if (i == window_count) {
+        windows[i].hwnd = hwnd;
+        windows[i].proc = 0;
+        window_count++;
+    }
+    before = windows[i].proc;
+    windows[i].proc = value;
+    return (int)before;
 }

@@ -66,16 +66,56 @@ Public Class ProgramTests
         Assert.Equal({"\0Music\01\0{0} - {1}\0Be brief.\0Anon\0\0\0", "\0Music\01\0{0} - {1}\0Be brief.\0Anon\0\0\0", "\0Music\00\0{0} - {1}\0\0\0\0\0"}, IO.File.ReadAllLines(MessengerLog))
     End Sub
 
+    Private Declare Function SetWindowLongA Lib "user32" (ByVal hWnd As Integer, ByVal nIndex As Integer, ByVal dwNewLong As Integer) As Integer
+
     <Fact>
     Public Sub HotkeyIsRegisteredWithoutAnError()
         Call New AltaTor.Quotes.Support.Settings().Save("HookWindowsQ", "true")
         Startup.gQuote = "Be brief.|Anon"
         Dim errors As Integer
+        Dim tray As frmQuote = Nothing
         Answering(Sub(dialog)
                       errors += 1
                       dialog.DialogResult = DialogResult.No
-                  End Sub, Sub() Call New frmQuote().AddIcon())
+                  End Sub, Sub()
+                               tray = New frmQuote()
+                               tray.AddIcon()
+                           End Sub)
         Assert.Equal(0, errors)
+        ' The window procedure went to the form's own window (the stand-in keeps one a window).
+        Assert.NotEqual(0, SetWindowLongA(tray.Handle.ToInt32, -4, 0))
+    End Sub
+
+    ''' <summary>
+    ''' Answers for the update server's version page from File, on this machine.
+    ''' </summary>
+    Private Class VersionPage
+        Implements Net.IWebRequestCreate
+        Public Shared ReadOnly File As String = IO.Path.GetTempFileName()
+
+        Public Function Create(ByVal uri As Uri) As Net.WebRequest Implements Net.IWebRequestCreate.Create
+            Return Net.WebRequest.Create(New Uri(File))
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Clicks Update with version on the server, and tells whether a popup offered it.
+    ''' </summary>
+    Private Function UpdateOffered(ByVal tray As frmQuote, ByVal version As String) As Boolean
+        IO.File.WriteAllText(VersionPage.File, "<Quotes version=""" & version & """ />")
+        tray.mnuUpdate.PerformClick()
+        Dim popups As List(Of TaskBarNotifier) = Application.OpenForms.OfType(Of TaskBarNotifier).ToList()
+        UpdateOffered = popups.Any(Function(popup) popup.Controls.Cast(Of Control).Any(Function(c) c.Text = "Version " & version & " available. Click to download."))
+        popups.ForEach(Sub(popup) popup.Close())
+    End Function
+
+    <Fact>
+    Public Sub UpdateIsOfferedForANewerVersionOnly()
+        Net.WebRequest.RegisterPrefix("http://updates.example/", New VersionPage)
+        Dim tray As New frmQuote
+
+        Assert.True(UpdateOffered(tray, "1.1"))
+        Assert.False(UpdateOffered(tray, "0.9.10.0"))
     End Sub
 
     ''' <summary>

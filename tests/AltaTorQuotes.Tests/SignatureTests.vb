@@ -91,10 +91,13 @@ Public Class SignatureTests
                       dialog.DialogResult = DialogResult.No
                   End Sub, Sub()
                                editor.mnuThunderbird.PerformClick()
+                               editor.HTMLSignature.InnerHtml = "Mine"
                                editor.mnuOutlook.PerformClick()
                                editor.mnuOutlookExpress.PerformClick()
                            End Sub)
-        Assert.Equal(1, asked)
+        Assert.Equal(2, asked)
+        ' Each new signature starts from the default text, whatever the editor showed before.
+        Assert.Equal(Store.Read(eSignatureType.TXT, 1), Store.Read(eSignatureType.TXT, 2))
 
         Dim prefs As String = IO.File.ReadAllText(IO.Path.Combine(profile, "prefs.js"))
         Assert.DoesNotContain("old.txt", prefs)
@@ -103,6 +106,27 @@ Public Class SignatureTests
         Assert.Equal(Store.File(eSignatureType.HTM, 3), Registry.GetValue("HKEY_CURRENT_USER\Identities\{test}\Software\Microsoft\Outlook Express\5.0\signatures\00000000", "file", ""))
         Assert.Equal({"Thunderbird", "Outlook", "OutlookExpress"}, {Store.Name(1), Store.Name(2), Store.Name(3)})
         Assert.Equal("OutlookExpress", editor.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SelectingASignatureAfterSavingTheNewOneShowsTheChosenOne()
+        Store.Add(Folder & "\one", HtmlTemplate, TextTemplate, "")
+        Dim editor As New frmSignature
+        editor.mnuNew.PerformClick()
+
+        Answering(Sub(dialog)
+                      If TypeOf dialog Is frmSaveSignature Then
+                          Dim save As frmSaveSignature = dialog
+                          save.txtSignatureName.Text = "Mine"
+                          save.cmdYes.PerformClick()
+                      Else
+                          dialog.DialogResult = DialogResult.Yes
+                      End If
+                  End Sub, Sub() editor.mnuSelect.MenuItems(0).PerformClick())
+
+        Assert.Equal("Mine", Store.Name(2))
+        Assert.Equal("one", editor.Text)
+        Assert.Equal(HtmlTemplate, editor.HTMLSignature.InnerHtml)
     End Sub
 
     <Fact>

@@ -112,7 +112,6 @@ Module Startup
     Public Sub ChangeQuote()
         Dim i As Integer
         Dim objSignature As AltaTor.Quotes.Data.Signature = New AltaTor.Quotes.Data.Signature
-        Dim Settings As New AltaTor.Quotes.Support.Settings
 
         gQuote = GetQuote()
         If objSignature.Count() > 0 Then
@@ -178,7 +177,6 @@ Module Startup
     Public Sub InvokeSignature()
         Dim DO_New As DataObject = New DataObject
         Dim DO_Clipboard As DataObject = New DataObject
-        Dim objQuotes As AltaTor.Quotes.Data.Quotes = New AltaTor.Quotes.Data.Quotes
         Dim objSignature As AltaTor.Quotes.Data.Signature = New AltaTor.Quotes.Data.Signature
         Dim sHTML, sText As String
         Dim bSignature As Boolean
@@ -320,7 +318,6 @@ Module Startup
 
     Private Function GetQuote() As String
         Dim objQuotes As AltaTor.Quotes.Data.Quotes = New AltaTor.Quotes.Data.Quotes
-        Dim Settings As New AltaTor.Quotes.Support.Settings
         GetQuote = objQuotes.Read(gQuoteFile, gQuotePos)
     End Function
 
@@ -333,7 +330,6 @@ Module Startup
         ' a module field for as long as the process lives.
         If Not singleInstance.WaitOne(1, True) Then
             QuotesAlreadyRunning = True
-        Else
         End If
 
     End Function

@@ -99,8 +99,6 @@ Public Class frmQuote
                                     "arguments='InvokeSignature' " & _
                                     "workingDirectory='" & AppDomain.CurrentDomain.BaseDirectory & "'").Replace("'", Chr(34))
 
-    Dim lHwnd As Int32 = 0
-
     lSettings = New AltaTor.Quotes.Support.Settings
     ' The setting must be exactly "true". The mIsHooked check keeps a second call from registering
     ' the hotkey twice.
@@ -135,7 +133,7 @@ Public Class frmQuote
 
     ' Asc("Q") is 81, which is also the virtual key code of the Q key, so with MOD_WIN this is
     ' Win+Q.
-    RegisterHotKey(Me.Handle.ToInt32, mAtomID, RegisterHotKeyModifiers.MOD_WIN, CInt(Asc("Q"))) ' WIN + Q
+    RegisterHotKey(Me.Handle.ToInt32, mAtomID, RegisterHotKeyModifiers.MOD_WIN, Asc("Q")) ' WIN + Q
 
     ' mIsHooked is set only on the in-process path. After the Shell path Unhook returns at once
     ' and Hook may run again.
@@ -301,7 +299,6 @@ Public Class frmQuote
   ''' </summary>
   Private Function UpdateAvailable(ByRef version As String) As Boolean
     Dim CurrentApplicationVersion As String
-    Dim UpdateApplicationVersion As String
     Dim Document As New XmlDocument
     Dim Elem As XmlElement
     CurrentApplicationVersion = Assembly.GetExecutingAssembly().GetName().Version.ToString
@@ -315,11 +312,10 @@ Public Class frmQuote
       If Not Document Is Nothing Then
         Elem = CType(Document.SelectSingleNode("Quotes"), XmlElement)
         version = Elem.GetAttribute("version")
-        UpdateApplicationVersion = version
 
         ' Compared part by part, so 1.0.10.0 is newer than 1.0.9.0. A version that is not a list
         ' of numbers ends in the Catch, and the result is False.
-        If New Version(CurrentApplicationVersion) < New Version(UpdateApplicationVersion) Then
+        If New Version(CurrentApplicationVersion) < New Version(version) Then
           Return True
         End If
 
@@ -608,7 +604,7 @@ Public Class frmQuote
 
   End Sub
   Public Sub FileEnumDataFiles_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FileEnumDataFiles.Click
-    Dim Index As Integer = FileEnumDataFiles.GetIndex(CType(eventSender, System.Windows.Forms.MenuItem))
+    Dim Index As Integer = FileEnumDataFiles.GetIndex(eventSender)
     Dim Quotes As AltaTor.Quotes.Data.Quotes
     Quotes = New AltaTor.Quotes.Data.Quotes
     Try
@@ -624,9 +620,7 @@ Public Class frmQuote
 
   End Sub
   Public Sub FileEnumClipboard_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FileEnumClipboard.Click
-    Dim Index As Integer = FileEnumClipboard.GetIndex(CType(eventSender, System.Windows.Forms.MenuItem))
-    Dim Quotes As AltaTor.Quotes.Data.Quotes
-    Quotes = New AltaTor.Quotes.Data.Quotes
+    Dim Index As Integer = FileEnumClipboard.GetIndex(eventSender)
     Try
       ' Make sure that no other check boxes are selected
       Dim lLBound As Integer
@@ -642,7 +636,7 @@ Public Class frmQuote
 
   End Sub
   Public Sub FileEnumEditFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FileEnumEditFile.Click
-    Dim Index As Integer = FileEnumEditFile.GetIndex(CType(eventSender, System.Windows.Forms.MenuItem))
+    Dim Index As Integer = FileEnumEditFile.GetIndex(eventSender)
     Dim Misc As Misc
     Misc = New Misc
     Try
@@ -796,9 +790,9 @@ Public Class frmQuote
   ''' </summary>
   Private Sub AddFileEnum(ByRef id As Integer, ByRef MenuName As String)
     If FileEnumDataFiles.UBound < id Then
-      FileEnumDataFiles.Load(CType(id, Short))
-      FileEnumClipboard.Load(CType(id, Short))
-      FileEnumEditFile.Load(CType(id, Short))
+      FileEnumDataFiles.Load(id)
+      FileEnumClipboard.Load(id)
+      FileEnumEditFile.Load(id)
     End If
     FileEnumDataFiles(id).Text = MenuName
     FileEnumClipboard(id).Text = MenuName

@@ -17,7 +17,6 @@ Public Class frmSignature
         InitializeComponent()
 
         Dim oSignatureData As New Data.Signature
-        Dim aSignatureNames As New ArrayList
 
         'Add any initialization after the InitializeComponent() call
         Me.ShowInTaskbar = False

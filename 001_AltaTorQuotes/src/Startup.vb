@@ -272,7 +272,7 @@ Module Startup
         ' This runs on the first start or when the version changes: the About dialog, autorun
         ' setup, and the default quote files.
         If LCase(Settings.Read("version")) <> Version Then
-            Altator.Quotes.UI.AboutDialog.ShowAbout("About")
+            AltaTor.Quotes.UI.AboutDialog.ShowAbout("About")
             Settings.Save("version", Version)
             If LCase(Settings.Read("AutoRun")) = "true" Then
                 Settings.SetQuotesOnStartup(True)

@@ -41,7 +41,7 @@ Public Class frmQuote
   Private Declare Function SetWindowLong Lib "user32" Alias "SetWindowLongA" (ByVal hWnd As Integer, ByVal nIndex As Integer, ByVal dwNewLong As WndProcA) As Integer
   Private Declare Function SetWindowLongA Lib "user32" (ByVal hWnd As Integer, ByVal nIndex As Integer, ByVal dwNewLong As Integer) As Integer
 
-  Private Const mWL_WNDPROC As Integer = -4
+  Private Const GWL_WNDPROC As Integer = -4
   Private Const WM_HOTKEY As Integer = &H312
 
   Private Enum RegisterHotKeyModifiers
@@ -90,7 +90,7 @@ Public Class frmQuote
     Dim lFullpath As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & CHOTKEYS
 
     Dim lSettings As AltaTor.Quotes.Support.Settings
-    Dim lLastConfigChange As DateTime
+    Dim lCreationTime As DateTime
     Dim lDateOfBeta As DateTime
 
     ' Set command for shell
@@ -104,13 +104,13 @@ Public Class frmQuote
     ' the hotkey twice.
     If lSettings.Read("HookWindowsQ") = "true" AndAlso Not mIsHooked Then
       If System.IO.File.Exists(lFullpath) Then
-        lLastConfigChange = System.IO.File.GetCreationTime(lFullpath)
+        lCreationTime = System.IO.File.GetCreationTime(lFullpath)
 
         ' Sometimes a file doesn't have a good data field
         lDateOfBeta = #9/10/2005#
         ' Both times are compared in UTC. A hotkeys.exe created after the cutoff registers the
         ' hotkey itself through Shell. An older one falls back to in-process registration.
-        If (lLastConfigChange.ToUniversalTime > lDateOfBeta.ToUniversalTime) Then
+        If (lCreationTime.ToUniversalTime > lDateOfBeta.ToUniversalTime) Then
           ' Launch hotkey, setting the hotkey
           Shell(lFullpath & " " & lHotKeyCommand, AppWinStyle.MinimizedFocus, False)
         Else
@@ -129,7 +129,7 @@ Public Class frmQuote
     ' and unregisters with this same id.
     mAtomID = GlobalAddAtom(Now)
     ' The returned value is kept so Unhook can pass it back through SetWindowLongA.
-    mlpPrevWndProc = SetWindowLong(Me.Handle.ToInt32, mWL_WNDPROC, callback)
+    mlpPrevWndProc = SetWindowLong(Me.Handle.ToInt32, GWL_WNDPROC, callback)
 
     ' Asc("Q") is 81, which is also the virtual key code of the Q key, so with MOD_WIN this is
     ' Win+Q.
@@ -148,7 +148,7 @@ Public Class frmQuote
       Return
     End If
     GlobalDeleteAtom(mAtomID)
-    SetWindowLongA(Me.Handle.ToInt32, mWL_WNDPROC, mlpPrevWndProc)
+    SetWindowLongA(Me.Handle.ToInt32, GWL_WNDPROC, mlpPrevWndProc)
     UnregisterHotKey(Me.Handle.ToInt32, mAtomID)
     mIsHooked = False
   End Sub
@@ -623,10 +623,10 @@ Public Class frmQuote
     Dim Index As Integer = FileEnumClipboard.GetIndex(eventSender)
     Try
       ' Make sure that no other check boxes are selected
-      Dim lLBound As Integer
+      Dim i As Integer
       ' Clears every item so no file stays shown as checked after adding.
-      For lLBound = 0 To FileEnumClipboard.Count - 1
-        FileEnumClipboard(lLBound).Checked = False
+      For i = 0 To FileEnumClipboard.Count - 1
+        FileEnumClipboard(i).Checked = False
       Next
 
       AddClipboardToFile(FileEnumClipboard(Index).Text)
@@ -756,10 +756,10 @@ Public Class frmQuote
       FileEnumDataFiles(i).Checked = False
     Next
     RandomSelect = CBool(lSettings.Read("RandomSelect"))
-    Dim _String As String
+    Dim lFileName As String
     i = 0
-    For Each _String In lQuotes.FileNames()
-      AddFileEnum(i, _String)
+    For Each lFileName In lQuotes.FileNames()
+      AddFileEnum(i, lFileName)
       ' In random mode a single file cannot be picked, so the items are disabled.
       If RandomSelect Then
         FileEnumDataFiles(i).Enabled = False
@@ -768,14 +768,14 @@ Public Class frmQuote
       End If
       ' The main QuoteFile entry matches without regard to case. The numbered
       ' QuoteFile1..FileCount entries below must match exactly.
-      If (AppDomain.CurrentDomain.BaseDirectory & "files\" & _String).ToLower = lSettings.Read("QuoteFile").ToLower Then
+      If (AppDomain.CurrentDomain.BaseDirectory & "files\" & lFileName).ToLower = lSettings.Read("QuoteFile").ToLower Then
         FileEnumDataFiles(i).Checked = True
       Else
         FileEnumDataFiles(i).Checked = False
       End If
       For Index = 1 To lQuotes.FileCount
         quotefile = lSettings.Read("QuoteFile" & Index)
-        If AppDomain.CurrentDomain.BaseDirectory & "files\" & _String = quotefile Then
+        If AppDomain.CurrentDomain.BaseDirectory & "files\" & lFileName = quotefile Then
           FileEnumDataFiles(i).Checked = True
         End If
       Next

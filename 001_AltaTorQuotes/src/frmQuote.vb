@@ -421,35 +421,35 @@ Public Class frmQuote
 #Region "Language"
   Private Sub mnuEnglish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEnglish.Click
     Try
-      ChangeLanguage(mnuEnglish, 100)
+      ChangeLanguage(mnuEnglish, ENUM_LANGUAGE.LANGUAGE_ENGLISH)
     Catch Ex As Exception
       ReportError(Ex)
     End Try
   End Sub
   Private Sub mnuSpanish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSpanish.Click
     Try
-      ChangeLanguage(mnuSpanish, 200)
+      ChangeLanguage(mnuSpanish, ENUM_LANGUAGE.LANGUAGE_SPANISH)
     Catch Ex As Exception
       ReportError(Ex)
     End Try
   End Sub
   Private Sub mnuGerman_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGerman.Click
     Try
-      ChangeLanguage(mnuGerman, 300)
+      ChangeLanguage(mnuGerman, ENUM_LANGUAGE.LANGUAGE_GERMAN)
     Catch Ex As Exception
       ReportError(Ex)
     End Try
   End Sub
   Private Sub mnuFrench_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFrench.Click
     Try
-      ChangeLanguage(mnuFrench, 400)
+      ChangeLanguage(mnuFrench, ENUM_LANGUAGE.LANGUAGE_FRENCH)
     Catch Ex As Exception
       ReportError(Ex)
     End Try
   End Sub
   Private Sub mnuDutch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDutch.Click
     Try
-      ChangeLanguage(mnuDutch, 500)
+      ChangeLanguage(mnuDutch, ENUM_LANGUAGE.LANGUAGE_DUTCH)
     Catch Ex As Exception
       ReportError(Ex)
     End Try
@@ -673,7 +673,7 @@ Public Class frmQuote
       Language.Checked = True
     Else
       mnuEnglish.Checked = True
-      SelectedLanguage = 100
+      SelectedLanguage = ENUM_LANGUAGE.LANGUAGE_ENGLISH
     End If
     gSelectedLanguage = SelectedLanguage
     Config.Save("LANGUAGE", gSelectedLanguage)

@@ -3,7 +3,7 @@ Imports AltaTor.Quotes.UI
 Imports Xunit
 
 ''' <summary>
-''' The start, the popup and About box (issue 5), Messenger, the hotkey and the installer (issue 6).
+''' The start, the popup and About box, Messenger, the hotkey and the installer.
 ''' </summary>
 Public Class ProgramTests
     Private ReadOnly MessengerLog As String = IO.Path.Combine(If(Environment.GetEnvironmentVariable("TMPDIR"), "/tmp"), "MsnMsgrUIManager.txt")

@@ -2,7 +2,7 @@ Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
-''' The tray menu's quote jobs (issue 3), through frmQuote's own menu items.
+''' The tray menu's quote jobs, through frmQuote's own menu items.
 ''' </summary>
 Public Class QuoteJobsTests
     Private ReadOnly Business As String = FilesFolder & "business.txt"

@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
-''' The signature store and the signature editor (issue 4).
+''' The signature store and the signature editor.
 ''' </summary>
 Public Class SignatureTests
     Private Const HtmlTemplate As String = "Hi<BR>&lt;Quote will be inserted here&gt;"

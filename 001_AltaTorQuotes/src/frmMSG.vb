@@ -40,17 +40,17 @@ Partial Friend Class frmMSG
 	
 	Private Sub Check1_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Check1.CheckStateChanged
 		
-		Dim objloc As AltaTor.Quotes.Support.Settings
-		objloc = New AltaTor.Quotes.Support.Settings
+		Dim objSettings As AltaTor.Quotes.Support.Settings
+		objSettings = New AltaTor.Quotes.Support.Settings
 		If Check1.CheckState Then
-			objloc.Save(gAskKey, "don't ask")
+			objSettings.Save(gAskKey, "don't ask")
 			If gAskKey = "AddClipboard" Then
 				' For AddClipboard, checking the box disables No, so a saved "don't ask" can only
 				' pair with Yes.
 				DefInstance.Command1(1).Enabled = False
 			End If
 		Else
-			objloc.Save(gAskKey, "ask")
+			objSettings.Save(gAskKey, "ask")
 			If gAskKey = "AddClipboard" Then
 				DefInstance.Command1(1).Enabled = True
 			End If

@@ -30,7 +30,7 @@ Public Class frmSaveSignature
         End Get
     End Property
     Private Sub cmdYes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdYes.Click
-        Dim mSig As New AltaTor.Quotes.Data.Signature
+        Dim oSignature As New AltaTor.Quotes.Data.Signature
         ' Both fields are stored before validation, so after a rejected attempt the properties
         ' still hold the last entered values.
         mSigName = txtSignatureName.Text
@@ -39,7 +39,7 @@ Public Class frmSaveSignature
             ErrorProvider.SetError(txtSignatureName, Language(79))
             Exit Sub
         End If
-        If mSig.Exists(mSigName) Then
+        If oSignature.Exists(mSigName) Then
             ErrorProvider.SetError(txtSignatureName, Language(78))
         Else
             ' Only this branch returns Yes. A blank name or a name that already exists keeps the
@@ -53,15 +53,15 @@ Public Class frmSaveSignature
         ErrorProvider.SetError(txtSignatureName, "")
     End Sub
     Private Sub cmdOutlook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOutlook.Click
-        Dim mSetting As New AltaTor.Quotes.Support.Settings
-        Dim mPath As String
-        If (IO.Directory.Exists(mSetting.OutlookSignaturePath)) Then
-            mPath = mSetting.OutlookSignaturePath
+        Dim oSettings As New AltaTor.Quotes.Support.Settings
+        Dim oPath As String
+        If (IO.Directory.Exists(oSettings.OutlookSignaturePath)) Then
+            oPath = oSettings.OutlookSignaturePath
         Else
             ' If the signature folder is missing, every "Signatures\" is removed, so
             ' "…\Microsoft\Signatures\" becomes "…\Microsoft\".
-            mPath = mSetting.OutlookSignaturePath.Replace("Signatures\", "")
+            oPath = oSettings.OutlookSignaturePath.Replace("Signatures\", "")
         End If
-        dirSignaturePath.Path = mPath
+        dirSignaturePath.Path = oPath
     End Sub
 End Class

@@ -298,10 +298,10 @@ Public Class frmQuote
   ''' error ends in the Catch, and the result is False.
   ''' </summary>
   Private Function UpdateAvailable(ByRef version As String) As Boolean
-    Dim CurrentApplicationVersion As String
+    Dim CurrentApplicationVersion As Version
     Dim Document As New XmlDocument
     Dim Elem As XmlElement
-    CurrentApplicationVersion = Assembly.GetExecutingAssembly().GetName().Version.ToString
+    CurrentApplicationVersion = Assembly.GetExecutingAssembly().GetName().Version
     Try
       Dim ReaderSettings As New XmlReaderSettings
       ' DTD declarations in the downloaded file are skipped rather than processed.
@@ -315,7 +315,7 @@ Public Class frmQuote
 
         ' Compared part by part, so 1.0.10.0 is newer than 1.0.9.0. A version that is not a list
         ' of numbers ends in the Catch, and the result is False.
-        If New Version(CurrentApplicationVersion) < New Version(version) Then
+        If CurrentApplicationVersion < New Version(version) Then
           Return True
         End If
 
